@@ -501,9 +501,9 @@ namespace ElteLin
 						else {
 							lblSmartState.Text = "DRIVE2 failure,Currently copying(ExtDRIVE->DRIVE1)";
 						}
-						LedDrive1.BackColor = Color.Lime;
+						LedDrive1.BackColor = Color.Orange;
 						LedDrive2.BackColor = Color.Red;
-						LedDrive3.BackColor = Color.Orange;
+						LedDrive3.BackColor = Color.Lime;
 						break;
 
 					case HDDSTS_ERR_RECON_4:
@@ -513,9 +513,9 @@ namespace ElteLin
 						else {
 							lblSmartState.Text = "DRIVE2 failure,Currently copying(ExtDRIVE<-DRIVE1)";
 						}
-						LedDrive1.BackColor = Color.Orange;
+						LedDrive1.BackColor = Color.Lime;
 						LedDrive2.BackColor = Color.Red;
-						LedDrive3.BackColor = Color.Lime;
+						LedDrive3.BackColor = Color.Orange;
 						break;
 
 					case HDDSTS_ERR_RECON_5:
@@ -525,8 +525,8 @@ namespace ElteLin
 						else {
 							lblSmartState.Text = "ExtDRIVE failure,Currently copying(DRIVE1<-DRIVE2)";
 						}
-						LedDrive1.BackColor = Color.Lime;
-						LedDrive2.BackColor = Color.Orange;
+						LedDrive1.BackColor = Color.Orange;
+						LedDrive2.BackColor = Color.Lime;
 						LedDrive3.BackColor = Color.Red;
 						break;
 
@@ -537,8 +537,8 @@ namespace ElteLin
 						else {
 							lblSmartState.Text = "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)";
 						}
-						LedDrive1.BackColor = Color.Orange;
-						LedDrive2.BackColor = Color.Lime;
+						LedDrive1.BackColor = Color.Lime;
+						LedDrive2.BackColor = Color.Orange;
 						LedDrive3.BackColor = Color.Red;
 						break;
 				}
