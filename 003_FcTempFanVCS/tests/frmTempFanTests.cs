@@ -1,0 +1,118 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using Xunit;
+
+namespace FcTempFanVCS.Tests
+{
+	// Each test writes the board state for the driver stand-in (stubs/FcSrasapiP) and shows the
+	// window as Main creates it; Load polls the driver.
+	public class frmTempFanTests : IDisposable
+	{
+		const string Sample = "fcsoftrasGetTempP 0 0 0 52 38|fcsoftrasGetFanInfP 0 0x05|fcsoftrasGetFanP 0 0 0xD0 0x07 0 0 0x10 0x0A";
+		const string SampleFans = "FAN1 :2000|FAN2 :None|FAN3 :2576|FAN4 :None|FAN5 :None";
+
+		readonly string state = Path.GetTempFileName();
+		readonly string log = Path.GetTempFileName();
+		frmTempFan form;
+
+		public frmTempFanTests()
+		{
+			Environment.SetEnvironmentVariable("FCSRASAPI_STATE", state);
+			Environment.SetEnvironmentVariable("FCSRASAPI_LOG", log);
+		}
+
+		public void Dispose()
+		{
+			if (form != null) form.Dispose();
+			File.Delete(state);
+			File.Delete(log);
+		}
+
+		void WriteState(string lines) { File.WriteAllText(state, lines.Replace('|', '\n') + "\n"); }
+
+		void Start(string lines)
+		{
+			WriteState(lines);
+			form = new frmTempFan();
+			form.Show();
+		}
+
+		void Tick()
+		{
+			typeof(frmTempFan).GetMethod("timer1_Tick", BindingFlags.NonPublic | BindingFlags.Instance)
+				.Invoke(form, new object[] { form, EventArgs.Empty });
+		}
+
+		Timer Timer1 { get { return (Timer)typeof(frmTempFan).GetField("timer1", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form); } }
+
+		string Temps { get { return form.lblTemp1.Text + "|" + form.lblTemp2.Text; } }
+
+		string Fans { get { return string.Join("|", new[] { form._lblFan_0, form._lblFan_1, form._lblFan_2, form._lblFan_3, form._lblFan_4 }.Select(l => l.Text)); } }
+
+		[Fact]
+		public void StartShowsTemperaturesAndFans()
+		{
+			Start(Sample);
+			Assert.Equal("CPU   :52|SYSTEM:38", Temps);
+			Assert.Equal(SampleFans, Fans);
+		}
+
+		[Fact]
+		public void EveryTickReadsAgain()
+		{
+			Start(Sample);
+			Assert.Equal(10000, Timer1.Interval);
+			Assert.True(Timer1.Enabled);
+			WriteState("fcsoftrasGetTempP 0 0 0 60 40|fcsoftrasGetFanInfP 0 0x01|fcsoftrasGetFanP 0 0 0xB8 0x0B");
+			Tick();
+			Assert.Equal("CPU   :60|SYSTEM:40", Temps);
+			Assert.Equal("FAN1 :3000|FAN2 :None|FAN3 :None|FAN4 :None|FAN5 :None", Fans);
+		}
+
+		[Fact]
+		public void FailedCallsShowNG()
+		{
+			File.Delete(state);
+			form = new frmTempFan();
+			form.Show();
+			Assert.Equal("NG|NG", Temps);
+			Assert.Equal("NG", form._lblFan_0.Text);
+		}
+
+		[Fact]
+		public void ClosingTheWindowClosesTheDriver()
+		{
+			Start(Sample);
+			Assert.Equal(new[] { "fcsoftrasOpenP" }, File.ReadAllLines(log));
+			form.Close();
+			Assert.Equal(new[] { "fcsoftrasOpenP", "fcsoftrasCloseP" }, File.ReadAllLines(log));
+		}
+
+		// The window starts on the sample state; the next tick reads the state of the row.
+		[Theory]
+		// Bit i of the fan-info byte marks fan i+1; each speed is 16-bit, low byte first.
+		[InlineData("fcsoftrasGetTempP 0 0 0 52 38|fcsoftrasGetFanInfP 0 0x1A|fcsoftrasGetFanP 0 0 0x11 0x11 0x34 0x12 0 0 0xFF 0x00 0x00 0x01",
+			"CPU   :52|SYSTEM:38", "FAN1 :None|FAN2 :4660|FAN3 :None|FAN4 :255|FAN5 :256", true)]
+		// A failed fan-info call or fan call shows NG on the first fan label only; a failed call
+		// stops the timer.
+		[InlineData("fcsoftrasGetTempP 0 0 0 52 38|fcsoftrasGetFanP 0 0 0xB8 0x0B",
+			"CPU   :52|SYSTEM:38", "NG|FAN2 :None|FAN3 :2576|FAN4 :None|FAN5 :None", false)]
+		[InlineData("fcsoftrasGetTempP 0 0 0 52 38|fcsoftrasGetFanInfP 0 0x1F",
+			"CPU   :52|SYSTEM:38", "NG|FAN2 :None|FAN3 :2576|FAN4 :None|FAN5 :None", false)]
+		// A failed temperature call shows NG twice; the fans are still read.
+		[InlineData("fcsoftrasGetTempP 1 0 0 60 40|fcsoftrasGetFanInfP 0 0x05|fcsoftrasGetFanP 0 0 0xD0 0x07 0 0 0x10 0x0A",
+			"NG|NG", SampleFans, false)]
+		public void TickShowsFansByMaskAndNGForFailedCalls(string lines, string temps, string fans, bool timerRuns)
+		{
+			Start(Sample);
+			WriteState(lines);
+			Tick();
+			Assert.Equal(temps, Temps);
+			Assert.Equal(fans, Fans);
+			Assert.Equal(timerRuns, Timer1.Enabled);
+		}
+	}
+}
