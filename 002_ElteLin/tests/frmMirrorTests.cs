@@ -1,59 +1,22 @@
 using System;
-using System.IO;
-using System.Reflection;
-using System.Windows.Forms;
 using Xunit;
 
 namespace ElteLin.Tests
 {
-	// Each test writes the board state for the driver stand-in (stubs/FcSrasapiP) and shows the
-	// window as Main creates it; Load polls the driver.
-	public class frmMirrorTests : IDisposable
+	public class frmMirrorTests : FormTest<frmMirror>
 	{
-		readonly string state = Path.GetTempFileName();
-		readonly string log = Path.GetTempFileName();
-		frmMirror form;
-
-		public frmMirrorTests()
+		// The mirror status code, and the progress call answering 45 when progress is true.
+		static string State(int code, bool progress)
 		{
-			Environment.SetEnvironmentVariable("FCSRASAPI_STATE", state);
-			Environment.SetEnvironmentVariable("FCSRASAPI_LOG", log);
+			return string.Format("fcsoftrasGetMirrorStatusP 0 0x{0:X2}", code) + (progress ? "|fcsoftrasGetMirrorReconProgressP 0 45" : "");
 		}
-
-		public void Dispose()
-		{
-			if (form != null) form.Dispose();
-			File.Delete(state);
-			File.Delete(log);
-		}
-
-		void WriteState(int code, bool progress)
-		{
-			File.WriteAllText(state, string.Format("fcsoftrasGetMirrorStatusP 0 0x{0:X2}\n", code)
-				+ (progress ? "fcsoftrasGetMirrorReconProgressP 0 45\n" : ""));
-		}
-
-		void Start(int code)
-		{
-			WriteState(code, true);
-			form = new frmMirror();
-			form.Show();
-		}
-
-		void Tick()
-		{
-			typeof(frmMirror).GetMethod("timer1_Tick", BindingFlags.NonPublic | BindingFlags.Instance)
-				.Invoke(form, new object[] { form, EventArgs.Empty });
-		}
-
-		Timer Timer1 { get { return (Timer)typeof(frmMirror).GetField("timer1", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form); } }
 
 		string Lamps { get { return form.LedDrive1.BackColor.Name + " " + form.LedDrive2.BackColor.Name + " " + form.LedDrive3.BackColor.Name; } }
 
 		[Fact]
 		public void StartShowsTheDriversState()
 		{
-			Start(0x20);
+			Start(State(0x20, true));
 			Assert.Equal("Currently copying(DRIVE1<-DRIVE2)45%", form.lblSmartState.Text);
 			Assert.Equal("Orange Lime Lime", Lamps);
 		}
@@ -61,10 +24,10 @@ namespace ElteLin.Tests
 		[Fact]
 		public void EveryTickShowsTheStateAgain()
 		{
-			Start(0x20);
+			Start(State(0x20, true));
 			Assert.Equal(30000, Timer1.Interval);
 			Assert.True(Timer1.Enabled);
-			WriteState(0x11, false);
+			WriteState(State(0x11, false));
 			Tick();
 			Assert.Equal("DRIVE2 failure", form.lblSmartState.Text);
 			Assert.Equal("Lime Red Lime", Lamps);
@@ -73,20 +36,11 @@ namespace ElteLin.Tests
 		[Fact]
 		public void FailedStatusCallShowsNoMirrorBoard()
 		{
-			File.Delete(state);
+			DeleteState();
 			form = new frmMirror();
 			form.Show();
 			Assert.Equal("None mirror board", form.lblSmartState.Text);
 			Assert.Equal("White White White", Lamps);
-		}
-
-		[Fact]
-		public void ClosingTheWindowClosesTheDriver()
-		{
-			Start(0x00);
-			Assert.Equal(new[] { "fcsoftrasOpenP" }, File.ReadAllLines(log));
-			form.Close();
-			Assert.Equal(new[] { "fcsoftrasOpenP", "fcsoftrasCloseP" }, File.ReadAllLines(log));
 		}
 
 		// The window starts with the progress call answering 45; the next tick, with it failing.
@@ -122,10 +76,10 @@ namespace ElteLin.Tests
 		[InlineData(0x45, "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)45%", "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)", "Lime Orange Red")]
 		public void EachStatusCodeShowsItsTextAndLamps(int code, string withProgress, string withoutProgress, string lamps)
 		{
-			Start(code);
+			Start(State(code, true));
 			Assert.Equal(withProgress, form.lblSmartState.Text);
 			Assert.Equal(lamps, Lamps);
-			WriteState(code, false);
+			WriteState(State(code, false));
 			Tick();
 			Assert.Equal(withoutProgress, form.lblSmartState.Text);
 			Assert.Equal(lamps, Lamps);

@@ -1,52 +1,13 @@
 using System;
-using System.IO;
 using System.Linq;
-using System.Reflection;
-using System.Windows.Forms;
 using Xunit;
 
 namespace FcTempFanVCS.Tests
 {
-	// Each test writes the board state for the driver stand-in (stubs/FcSrasapiP) and shows the
-	// window as Main creates it; Load polls the driver.
-	public class frmTempFanTests : IDisposable
+	public class frmTempFanTests : FormTest<frmTempFan>
 	{
 		const string Sample = "fcsoftrasGetTempP 0 0 0 52 38|fcsoftrasGetFanInfP 0 0x05|fcsoftrasGetFanP 0 0 0xD0 0x07 0 0 0x10 0x0A";
 		const string SampleFans = "FAN1 :2000|FAN2 :None|FAN3 :2576|FAN4 :None|FAN5 :None";
-
-		readonly string state = Path.GetTempFileName();
-		readonly string log = Path.GetTempFileName();
-		frmTempFan form;
-
-		public frmTempFanTests()
-		{
-			Environment.SetEnvironmentVariable("FCSRASAPI_STATE", state);
-			Environment.SetEnvironmentVariable("FCSRASAPI_LOG", log);
-		}
-
-		public void Dispose()
-		{
-			if (form != null) form.Dispose();
-			File.Delete(state);
-			File.Delete(log);
-		}
-
-		void WriteState(string lines) { File.WriteAllText(state, lines.Replace('|', '\n') + "\n"); }
-
-		void Start(string lines)
-		{
-			WriteState(lines);
-			form = new frmTempFan();
-			form.Show();
-		}
-
-		void Tick()
-		{
-			typeof(frmTempFan).GetMethod("timer1_Tick", BindingFlags.NonPublic | BindingFlags.Instance)
-				.Invoke(form, new object[] { form, EventArgs.Empty });
-		}
-
-		Timer Timer1 { get { return (Timer)typeof(frmTempFan).GetField("timer1", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(form); } }
 
 		string Temps { get { return form.lblTemp1.Text + "|" + form.lblTemp2.Text; } }
 
@@ -75,20 +36,11 @@ namespace FcTempFanVCS.Tests
 		[Fact]
 		public void FailedCallsShowNG()
 		{
-			File.Delete(state);
+			DeleteState();
 			form = new frmTempFan();
 			form.Show();
 			Assert.Equal("NG|NG", Temps);
 			Assert.Equal("NG", form._lblFan_0.Text);
-		}
-
-		[Fact]
-		public void ClosingTheWindowClosesTheDriver()
-		{
-			Start(Sample);
-			Assert.Equal(new[] { "fcsoftrasOpenP" }, File.ReadAllLines(log));
-			form.Close();
-			Assert.Equal(new[] { "fcsoftrasOpenP", "fcsoftrasCloseP" }, File.ReadAllLines(log));
 		}
 
 		// The window starts on the sample state; the next tick reads the state of the row.
