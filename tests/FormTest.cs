@@ -29,8 +29,6 @@ public abstract class FormTest<TForm> : IDisposable where TForm : Form, new()
 	// One line per entry point, the lines separated by '|'.
 	protected void WriteState(string lines) { File.WriteAllText(state, lines.Replace('|', '\n') + "\n"); }
 
-	protected void DeleteState() { File.Delete(state); }
-
 	protected void Start(string lines)
 	{
 		WriteState(lines);

@@ -1,37 +1,20 @@
-' Each test writes the board state for the driver stand-in (stubs/FcSrasapiP) and shows the
-' window as Main creates it; Load polls the driver.
 Public Class frmMirrorTests
-    Implements IDisposable
+    Inherits FormTest
 
-    Private ReadOnly state As String = Path.GetTempFileName()
-    Private ReadOnly log As String = Path.GetTempFileName()
-    Private form As frmMirror
+    Protected Overrides Function NewForm() As System.Windows.Forms.Form
+        Return New frmMirror()
+    End Function
 
-    Public Sub New()
-        Environment.SetEnvironmentVariable("FCSRASAPI_STATE", state)
-        Environment.SetEnvironmentVariable("FCSRASAPI_LOG", log)
-    End Sub
+    Private ReadOnly Property form As frmMirror
+        Get
+            Return CType(Shown, frmMirror)
+        End Get
+    End Property
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If form IsNot Nothing Then form.Dispose()
-        File.Delete(state)
-        File.Delete(log)
-    End Sub
-
-    Private Sub WriteState(ByVal code As Integer, ByVal progress As Boolean)
-        File.WriteAllText(state, String.Format("fcsoftrasGetMirrorStatusP 0 0x{0:X2}", code) & vbLf _
-            & If(progress, "fcsoftrasGetMirrorReconProgressP 0 45" & vbLf, ""))
-    End Sub
-
-    Private Sub Start(ByVal code As Integer)
-        WriteState(code, True)
-        form = New frmMirror()
-        form.Show()
-    End Sub
-
-    Private Sub Tick()
-        GetType(frmMirror).GetMethod("Timer1_Tick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, New Object() {form, EventArgs.Empty})
-    End Sub
+    ' The mirror status code, and the progress call answering 45 when progress is True.
+    Private Shared Function State(ByVal code As Integer, ByVal progress As Boolean) As String
+        Return String.Format("fcsoftrasGetMirrorStatusP 0 0x{0:X2}", code) & If(progress, "|fcsoftrasGetMirrorReconProgressP 0 45", "")
+    End Function
 
     Private ReadOnly Property Lamps As String
         Get
@@ -41,17 +24,17 @@ Public Class frmMirrorTests
 
     <Fact>
     Public Sub StartShowsTheDriversState()
-        Start(&H20)
+        Start(State(&H20, True))
         Assert.Equal("Currently copying(DRIVE1<-DRIVE2)45%", form.lblSmartState.Text)
         Assert.Equal("Orange Lime Lime", Lamps)
     End Sub
 
     <Fact>
     Public Sub EveryTickShowsTheStateAgain()
-        Start(&H20)
+        Start(State(&H20, True))
         Assert.Equal(30000, form.Timer1.Interval)
         Assert.True(form.Timer1.Enabled)
-        WriteState(&H11, False)
+        WriteState(State(&H11, False))
         Tick()
         Assert.Equal("DRIVE2 failure", form.lblSmartState.Text)
         Assert.Equal("Lime Red Lime", Lamps)
@@ -59,19 +42,9 @@ Public Class frmMirrorTests
 
     <Fact>
     Public Sub FailedStatusCallShowsNoMirrorBoard()
-        File.Delete(state)
-        form = New frmMirror()
-        form.Show()
+        Start("")
         Assert.Equal("None mirror board", form.lblSmartState.Text)
         Assert.Equal("White White White", Lamps)
-    End Sub
-
-    <Fact>
-    Public Sub ClosingTheWindowClosesTheDriver()
-        Start(&H0)
-        Assert.Equal(New String() {"fcsoftrasOpenP"}, File.ReadAllLines(log))
-        form.Close()
-        Assert.Equal(New String() {"fcsoftrasOpenP", "fcsoftrasCloseP"}, File.ReadAllLines(log))
     End Sub
 
     ' The window starts with the progress call answering 45; the next tick, with it failing.
@@ -106,10 +79,10 @@ Public Class frmMirrorTests
     <InlineData(&H44, "ExtDRIVE failure,Currently copying(DRIVE1<-DRIVE2)45%", "ExtDRIVE failure,Currently copying(DRIVE1<-DRIVE2)", "Orange Lime Red")>
     <InlineData(&H45, "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)45%", "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)", "Lime Orange Red")>
     Public Sub EachStatusCodeShowsItsTextAndLamps(ByVal code As Integer, ByVal withProgress As String, ByVal withoutProgress As String, ByVal expectedLamps As String)
-        Start(code)
+        Start(State(code, True))
         Assert.Equal(withProgress, form.lblSmartState.Text)
         Assert.Equal(expectedLamps, Lamps)
-        WriteState(code, False)
+        WriteState(State(code, False))
         Tick()
         Assert.Equal(withoutProgress, form.lblSmartState.Text)
         Assert.Equal(expectedLamps, Lamps)

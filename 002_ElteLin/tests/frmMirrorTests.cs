@@ -36,9 +36,7 @@ namespace ElteLin.Tests
 		[Fact]
 		public void FailedStatusCallShowsNoMirrorBoard()
 		{
-			DeleteState();
-			form = new frmMirror();
-			form.Show();
+			Start("");
 			Assert.Equal("None mirror board", form.lblSmartState.Text);
 			Assert.Equal("White White White", Lamps);
 		}

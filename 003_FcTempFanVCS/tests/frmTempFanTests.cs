@@ -36,9 +36,7 @@ namespace FcTempFanVCS.Tests
 		[Fact]
 		public void FailedCallsShowNG()
 		{
-			DeleteState();
-			form = new frmTempFan();
-			form.Show();
+			Start("");
 			Assert.Equal("NG|NG", Temps);
 			Assert.Equal("NG", form._lblFan_0.Text);
 		}

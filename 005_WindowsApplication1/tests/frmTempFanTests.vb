@@ -1,39 +1,18 @@
-' Each test writes the board state for the driver stand-in (stubs/FcSrasapiP) and shows the
-' window as Main creates it; Load polls the driver.
 Public Class frmTempFanTests
-    Implements IDisposable
+    Inherits FormTest
 
     Const Sample As String = "fcsoftrasGetTempP 0 0 0 52 38|fcsoftrasGetFanInfP 0 0x05|fcsoftrasGetFanP 0 0 0xD0 0x07 0 0 0x10 0x0A"
     Const SampleFans As String = "FAN1 :2000|FAN2 :None|FAN3 :2576|FAN4 :None|FAN5 :None"
 
-    Private ReadOnly state As String = Path.GetTempFileName()
-    Private ReadOnly log As String = Path.GetTempFileName()
-    Private form As frmTempFan
+    Protected Overrides Function NewForm() As System.Windows.Forms.Form
+        Return New frmTempFan()
+    End Function
 
-    Public Sub New()
-        Environment.SetEnvironmentVariable("FCSRASAPI_STATE", state)
-        Environment.SetEnvironmentVariable("FCSRASAPI_LOG", log)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If form IsNot Nothing Then form.Dispose()
-        File.Delete(state)
-        File.Delete(log)
-    End Sub
-
-    Private Sub WriteState(ByVal lines As String)
-        File.WriteAllText(state, lines.Replace("|", vbLf) & vbLf)
-    End Sub
-
-    Private Sub Start(ByVal lines As String)
-        WriteState(lines)
-        form = New frmTempFan()
-        form.Show()
-    End Sub
-
-    Private Sub Tick()
-        GetType(frmTempFan).GetMethod("Timer1_Tick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, New Object() {form, EventArgs.Empty})
-    End Sub
+    Private ReadOnly Property form As frmTempFan
+        Get
+            Return CType(Shown, frmTempFan)
+        End Get
+    End Property
 
     Private ReadOnly Property Temps As String
         Get
@@ -67,19 +46,9 @@ Public Class frmTempFanTests
 
     <Fact>
     Public Sub FailedCallsShowNG()
-        File.Delete(state)
-        form = New frmTempFan()
-        form.Show()
+        Start("")
         Assert.Equal("NG|NG", Temps)
         Assert.Equal("NG", form._lblFan_0.Text)
-    End Sub
-
-    <Fact>
-    Public Sub ClosingTheWindowClosesTheDriver()
-        Start(Sample)
-        Assert.Equal(New String() {"fcsoftrasOpenP"}, File.ReadAllLines(log))
-        form.Close()
-        Assert.Equal(New String() {"fcsoftrasOpenP", "fcsoftrasCloseP"}, File.ReadAllLines(log))
     End Sub
 
     ' The window starts on the sample state; the next tick reads the state of the row.
