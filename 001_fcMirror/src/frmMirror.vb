@@ -248,7 +248,7 @@ Friend Class frmMirror
                 ' appears only when the status call fails. A code that matches no Case leaves the
                 ' text and lamps from the previous poll. On the very first poll, that means the
                 ' designer text "Label1" and the designer colors.
-                Select Case Buff(0)
+                Select Case Buff(1)
                     Case HDDSTS_NORMAL
                         .Text = "Normal"
                         LedDrive1.BackColor = System.Drawing.Color.Lime

@@ -11,9 +11,10 @@ Public Class frmMirrorTests
         End Get
     End Property
 
-    ' The mirror status code, and the progress call answering 45 when progress is True.
+    ' A connected drive on a mirror board (&HC0 in byte 0), the mirror status code in byte 1,
+    ' and the progress call answering 45 when progress is True.
     Private Shared Function State(ByVal code As Integer, ByVal progress As Boolean) As String
-        Return String.Format("fcsoftrasGetMirrorStatusP 0 0x{0:X2}", code) & If(progress, "|fcsoftrasGetMirrorReconProgressP 0 45", "")
+        Return String.Format("fcsoftrasGetMirrorStatusP 0 0xC0 0x{0:X2}", code) & If(progress, "|fcsoftrasGetMirrorReconProgressP 0 45", "")
     End Function
 
     Private ReadOnly Property Lamps As String

@@ -253,8 +253,8 @@ namespace ElteLin
 			byte riosResidues = 0;
 
 			// Both status and progress are queried with HDDSTS_PRI_MAS as the drive number, and
-			// only buff[0] is read. That byte is the array state code; the other three bytes are
-			// never examined.
+			// only buff[1] is read. That byte is the array state code; buff[0] holds the HDDCONN_
+			// bits and the last two bytes are never examined.
 			int iState = fcsoftrasGetMirrorStatusP(HDDSTS_PRI_MAS, ref buff);
 
 			// Any non-zero result, not only FCSRASAPI_DRVERR, falls to the "None mirror board"
@@ -262,7 +262,7 @@ namespace ElteLin
 			if (iState == FCSRASAPI_SUCCESS) {
 				//ミラードライブ状態判定
 
-				switch (buff[0]) {
+				switch (buff[1]) {
 					case HDDSTS_NORMAL:
 						lblSmartState.Text = "Normal";
 						LedDrive1.BackColor = Color.Lime;

@@ -234,7 +234,7 @@ public class frmMirror : System.Windows.Forms.Form
 #region 状態書き換え処理
 	private void subSetMirrorState()
 	{
-		// Only buff[0], the state code, is read after the call.
+		// Only buff[1], the state code, is read after the call; buff[0] holds the HDDCONN_ bits.
 		byte[] buff = new byte[3];
 		byte mirrorrecon = 0;
 		int ret;
@@ -244,7 +244,7 @@ public class frmMirror : System.Windows.Forms.Form
 		if( ret == FCSRASAPI_SUCCESS ) {//　正常に終了した
 			// Codes not listed here, such as HDDSTS_ERR_DRV3 and HDDSTS_ERR_DRV4, change nothing,
 			// so the window keeps showing the previous state.
-			switch (buff[0]) {
+			switch (buff[1]) {
 				case HDDSTS_NORMAL: //通常
 					lblSmartState.Text = "Normal";
 					LedDrive1.BackColor = Color.Lime;

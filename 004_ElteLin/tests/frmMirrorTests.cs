@@ -5,10 +5,11 @@ namespace ElteLin.Tests
 {
 	public class frmMirrorTests : FormTest<frmMirror>
 	{
-		// The mirror status code, and the progress call answering 45 when progress is true.
+		// A connected drive on a mirror board (0xC0 in byte 0), the mirror status code in byte 1,
+		// and the progress call answering 45 when progress is true.
 		static string State(int code, bool progress)
 		{
-			return string.Format("fcsoftrasGetMirrorStatusP 0 0x{0:X2}", code) + (progress ? "|fcsoftrasGetMirrorReconProgressP 0 45" : "");
+			return string.Format("fcsoftrasGetMirrorStatusP 0 0xC0 0x{0:X2}", code) + (progress ? "|fcsoftrasGetMirrorReconProgressP 0 45" : "");
 		}
 
 		string Lamps { get { return form.LedDrive1.BackColor.Name + " " + form.lblAllow.Text + " " + form.LedDrive2.BackColor.Name; } }

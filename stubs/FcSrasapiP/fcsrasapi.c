@@ -6,7 +6,7 @@
  * On every call it reads the file that the environment variable FCSRASAPI_STATE names. Each
  * line is an entry point's name, its return code and then the bytes to copy to the caller
  * (for fcsoftrasGetMirrorReconProgressP, the progress byte), as decimal or 0x hex numbers:
- *     fcsoftrasGetMirrorStatusP 0 0x20
+ *     fcsoftrasGetMirrorStatusP 0 0xC0 0x20
  *     fcsoftrasGetMirrorReconProgressP 0 45
  * Only the bytes the line gives are copied. With no file, or no line for the call, the call
  * returns 1 (FCSRASAPI_DRVERR). Other lines, such as comments, are passed over.
