@@ -66,7 +66,7 @@ Friend Class frmMirror
 
     ''' <summary>
     ''' These are the DriveNum identifiers from the header: &amp;H10, &amp;H20, &amp;H30 and
-    ''' &amp;H40. The calls in this form only pass &amp;H10S, the primary master.
+    ''' &amp;H40. The calls in this form only pass HDDSTS_PRI_MAS, the primary master.
     ''' </summary>
     Private Const HDDSTS_PRI_MAS As Short = 16
     Private Const HDDSTS_PRI_SRV As Short = 32
@@ -238,7 +238,7 @@ Friend Class frmMirror
         ' starting value of this local never reaches the text.
         Dim progress As Byte
         '現在のミラー状態を取得
-        rnum = fcsoftrasGetMirrorStatus(&H10S, Buff)
+        rnum = fcsoftrasGetMirrorStatus(HDDSTS_PRI_MAS, Buff)
         ' Only FCSRASAPI_SUCCESS is tested for. FCSRASAPI_DRVERR or any other nonzero return takes
         ' the Else branch: it is reported as no mirror board and all three lamps turn white.
         If rnum = FCSRASAPI_SUCCESS Then
@@ -289,8 +289,8 @@ Friend Class frmMirror
                         ' The percentage is appended with no separator, so a progress of 45 gives
                         ' "Currently copying(DRIVE1<-DRIVE2)45%". If the progress call fails, the
                         ' same text is shown without a figure. Like the status query, this call
-                        ' always passes &H10S, the HDDSTS_PRI_MAS value.
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        ' always passes HDDSTS_PRI_MAS.
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "Currently copying(DRIVE1<-DRIVE2)" & progress & "%"
                         Else
                             .Text = "Currently copying(DRIVE1<-DRIVE2)"
@@ -299,7 +299,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Lime
                         LedDrive3.BackColor = System.Drawing.Color.Lime
                     Case HDDSTS_RECON_2
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "Currently copying(DRIVE1->DRIVE2)" & progress & "%"
                         Else
                             .Text = "Currently copying(DRIVE1->DRIVE2)"
@@ -308,7 +308,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Orange
                         LedDrive3.BackColor = System.Drawing.Color.Lime
                     Case HDDSTS_RECON_3
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "Currently copying(ExtDRIVE->DRIVE1)" & progress & "%"
                         Else
                             .Text = "Currently copying(ExtDRIVE->DRIVE1)"
@@ -317,7 +317,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Lime
                         LedDrive3.BackColor = System.Drawing.Color.Lime
                     Case HDDSTS_RECON_4
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "Currently copying(ExtDRIVE<-DRIVE1)" & progress & "%"
                         Else
                             .Text = "Currently copying(ExtDRIVE<-DRIVE1)"
@@ -326,7 +326,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Lime
                         LedDrive3.BackColor = System.Drawing.Color.Orange
                     Case HDDSTS_RECON_5
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "Currently copying(ExtDRIVE->DRIVE2)" & progress & "%"
                         Else
                             .Text = "Currently copying(ExtDRIVE->DRIVE2)"
@@ -335,7 +335,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Orange
                         LedDrive3.BackColor = System.Drawing.Color.Lime
                     Case HDDSTS_RECON_6
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "Currently copying(ExtDRIVE<-DRIVE2)" & progress & "%"
                         Else
                             .Text = "Currently copying(ExtDRIVE<-DRIVE2)"
@@ -344,7 +344,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Lime
                         LedDrive3.BackColor = System.Drawing.Color.Orange
                     Case HDDSTS_RECON_7
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "Currently copying(DRIVE1->ExtDRIVE,DRIVE2)" & progress & "%"
                         Else
                             .Text = "Currently copying(DRIVE1->ExtDRIVE,DRIVE2)"
@@ -353,7 +353,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Orange
                         LedDrive3.BackColor = System.Drawing.Color.Orange
                     Case HDDSTS_RECON_8
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "Currently copying(DRIVE2->ExtDRIVE,DRIVE1)" & progress & "%"
                         Else
                             .Text = "Currently copying(DRIVE2->ExtDRIVE,DRIVE1)"
@@ -362,7 +362,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Lime
                         LedDrive3.BackColor = System.Drawing.Color.Orange
                     Case HDDSTS_RECON_9
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "Currently copying(ExtDRIVE->DRIVE1,DRIVE2)" & progress & "%"
                         Else
                             .Text = "Currently copying(ExtDRIVE->DRIVE1,DRIVE2)"
@@ -403,7 +403,7 @@ Friend Class frmMirror
                         LedDrive3.BackColor = System.Drawing.Color.Lime
 
                     Case HDDSTS_ERR_RECON_1
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "DRIVE1 failure,Currently copying(ExtDRIVE->DRIVE2)" & progress & "%"
                         Else
                             .Text = "Drive1 failure,Currently copying(ExtDRIVE->DRIVE2)"
@@ -412,7 +412,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Orange
                         LedDrive3.BackColor = System.Drawing.Color.Lime
                     Case HDDSTS_ERR_RECON_2
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "DRIVE1 failure,Currently copying(ExtDRIVE<-DRIVE2)" & progress & "%"
                         Else
                             .Text = "Drive1 failure,Currently copying(ExtDRIVE<-DRIVE2)"
@@ -421,7 +421,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Lime
                         LedDrive3.BackColor = System.Drawing.Color.Orange
                     Case HDDSTS_ERR_RECON_3
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "DRIVE2 failure,Currently copying(ExtDRIVE->DRIVE1)" & progress & "%"
                         Else
                             .Text = "DRIVE2 failure,Currently copying(ExtDRIVE->DRIVE1)"
@@ -430,7 +430,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Red
                         LedDrive3.BackColor = System.Drawing.Color.Lime
                     Case HDDSTS_ERR_RECON_4
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "DRIVE2 failure,Currently copying(ExtDRIVE<-DRIVE1)" & progress & "%"
                         Else
                             .Text = "DRIVE2 failure,Currently copying(ExtDRIVE<-DRIVE1)"
@@ -439,7 +439,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Red
                         LedDrive3.BackColor = System.Drawing.Color.Orange
                     Case HDDSTS_ERR_RECON_5
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "ExtDRIVE failure,Currently copying(DRIVE1<-DRIVE2)" & progress & "%"
                         Else
                             .Text = "ExtDRIVE failure,Currently copying(DRIVE1<-DRIVE2)"
@@ -448,7 +448,7 @@ Friend Class frmMirror
                         LedDrive2.BackColor = System.Drawing.Color.Lime
                         LedDrive3.BackColor = System.Drawing.Color.Red
                     Case HDDSTS_ERR_RECON_6
-                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(&H10S, progress) Then
+                        If FCSRASAPI_SUCCESS = fcsoftrasGetMirrorReconProgress(HDDSTS_PRI_MAS, progress) Then
                             .Text = "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)" & progress & "%"
                         Else
                             .Text = "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)"
