@@ -250,7 +250,7 @@ namespace ElteLin
 			byte[] buff = new byte[4];
 			// Reset on every poll, so a failed progress query cannot carry over a value from an
 			// earlier tick.
-			byte riosResidues = 0;
+			byte progress = 0;
 
 			// Both status and progress are queried with HDDSTS_PRI_MAS as the drive number, and
 			// only buff[1] is read. That byte is the array state code; buff[0] holds the HDDCONN_
@@ -316,10 +316,10 @@ namespace ElteLin
 						// Progress success is tested against a literal 0, the same value as
 						// FCSRASAPI_SUCCESS. If the query fails, the label drops the percentage
 						// instead of showing a stale one.
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
 							// The byte is appended as decimal with no space, e.g. 45 gives
 							// "Currently copying(DRIVE1<-DRIVE2)45%".
-							lblSmartState.Text = "Currently copying(DRIVE1<-DRIVE2)" + riosResidues + "%";
+							lblSmartState.Text = "Currently copying(DRIVE1<-DRIVE2)" + progress + "%";
 						} else {
 							lblSmartState.Text = "Currently copying(DRIVE1<-DRIVE2)";
 						}
@@ -329,8 +329,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_2:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "Currently copying(DRIVE1->DRIVE2)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "Currently copying(DRIVE1->DRIVE2)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "Currently copying(DRIVE1->DRIVE2)";
@@ -341,8 +341,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_3:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS,ref riosResidues) == 0) {
-							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE1)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS,ref progress) == 0) {
+							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE1)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE1)";
@@ -353,8 +353,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_4:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "Currently copying(ExtDRIVE<-DRIVE1)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "Currently copying(ExtDRIVE<-DRIVE1)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "Currently copying(ExtDRIVE<-DRIVE1)";
@@ -365,8 +365,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_5:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE2)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE2)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE2)";
@@ -377,8 +377,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_6:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "Currently copying(ExtDRIVE<-DRIVE2)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "Currently copying(ExtDRIVE<-DRIVE2)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "Currently copying(ExtDRIVE<-DRIVE2)";
@@ -390,8 +390,8 @@ namespace ElteLin
 
 					// One source feeds two targets here, so both targets turn Orange.
 					case HDDSTS_RECON_7:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "Currently copying(DRIVE1->ExtDRIVE,DRIVE2)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "Currently copying(DRIVE1->ExtDRIVE,DRIVE2)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "Currently copying(DRIVE1->ExtDRIVE,DRIVE2)";
@@ -402,8 +402,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_8:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "Currently copying(DRIVE2->ExtDRIVE,DRIVE1)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "Currently copying(DRIVE2->ExtDRIVE,DRIVE1)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "Currently copying(DRIVE2->ExtDRIVE,DRIVE1)";
@@ -414,8 +414,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_9:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE1,DRIVE2)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE1,DRIVE2)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE1,DRIVE2)";
@@ -471,8 +471,8 @@ namespace ElteLin
 					// Red marks the failed drive, Orange the drive being written and Lime the
 					// source.
 					case HDDSTS_ERR_RECON_1:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "DRIVE1 failure,Currently copying(ExtDRIVE->DRIVE2)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "DRIVE1 failure,Currently copying(ExtDRIVE->DRIVE2)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "DRIVE1 failure,Currently copying(ExtDRIVE->DRIVE2)";
@@ -483,8 +483,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_ERR_RECON_2:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "DRIVE1 failure,Currently copying(ExtDRIVE<-DRIVE2)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "DRIVE1 failure,Currently copying(ExtDRIVE<-DRIVE2)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "DRIVE1 failure,Currently copying(ExtDRIVE<-DRIVE2)";
@@ -495,8 +495,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_ERR_RECON_3:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "DRIVE2 failure,Currently copying(ExtDRIVE->DRIVE1)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "DRIVE2 failure,Currently copying(ExtDRIVE->DRIVE1)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "DRIVE2 failure,Currently copying(ExtDRIVE->DRIVE1)";
@@ -507,8 +507,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_ERR_RECON_4:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "DRIVE2 failure,Currently copying(ExtDRIVE<-DRIVE1)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "DRIVE2 failure,Currently copying(ExtDRIVE<-DRIVE1)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "DRIVE2 failure,Currently copying(ExtDRIVE<-DRIVE1)";
@@ -519,8 +519,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_ERR_RECON_5:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "ExtDRIVE failure,Currently copying(DRIVE1<-DRIVE2)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "ExtDRIVE failure,Currently copying(DRIVE1<-DRIVE2)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "ExtDRIVE failure,Currently copying(DRIVE1<-DRIVE2)";
@@ -531,8 +531,8 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_ERR_RECON_6:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref riosResidues) == 0) {
-							lblSmartState.Text = "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)" + riosResidues + "%";
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+							lblSmartState.Text = "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)" + progress + "%";
 						}
 						else {
 							lblSmartState.Text = "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)";
