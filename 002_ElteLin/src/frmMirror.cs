@@ -313,10 +313,9 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_1:
-						// Progress success is tested against a literal 0, the same value as
-						// FCSRASAPI_SUCCESS. If the query fails, the label drops the percentage
-						// instead of showing a stale one.
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						// If the progress query fails, the label drops the percentage instead of
+						// showing a stale one.
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							// The byte is appended as decimal with no space, e.g. 45 gives
 							// "Currently copying(DRIVE1<-DRIVE2)45%".
 							lblSmartState.Text = "Currently copying(DRIVE1<-DRIVE2)" + progress + "%";
@@ -329,7 +328,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_2:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "Currently copying(DRIVE1->DRIVE2)" + progress + "%";
 						}
 						else {
@@ -341,7 +340,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_3:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS,ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS,ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE1)" + progress + "%";
 						}
 						else {
@@ -353,7 +352,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_4:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "Currently copying(ExtDRIVE<-DRIVE1)" + progress + "%";
 						}
 						else {
@@ -365,7 +364,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_5:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE2)" + progress + "%";
 						}
 						else {
@@ -377,7 +376,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_6:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "Currently copying(ExtDRIVE<-DRIVE2)" + progress + "%";
 						}
 						else {
@@ -390,7 +389,7 @@ namespace ElteLin
 
 					// One source feeds two targets here, so both targets turn Orange.
 					case HDDSTS_RECON_7:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "Currently copying(DRIVE1->ExtDRIVE,DRIVE2)" + progress + "%";
 						}
 						else {
@@ -402,7 +401,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_8:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "Currently copying(DRIVE2->ExtDRIVE,DRIVE1)" + progress + "%";
 						}
 						else {
@@ -414,7 +413,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_RECON_9:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "Currently copying(ExtDRIVE->DRIVE1,DRIVE2)" + progress + "%";
 						}
 						else {
@@ -471,7 +470,7 @@ namespace ElteLin
 					// Red marks the failed drive, Orange the drive being written and Lime the
 					// source.
 					case HDDSTS_ERR_RECON_1:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "DRIVE1 failure,Currently copying(ExtDRIVE->DRIVE2)" + progress + "%";
 						}
 						else {
@@ -483,7 +482,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_ERR_RECON_2:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "DRIVE1 failure,Currently copying(ExtDRIVE<-DRIVE2)" + progress + "%";
 						}
 						else {
@@ -495,7 +494,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_ERR_RECON_3:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "DRIVE2 failure,Currently copying(ExtDRIVE->DRIVE1)" + progress + "%";
 						}
 						else {
@@ -507,7 +506,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_ERR_RECON_4:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "DRIVE2 failure,Currently copying(ExtDRIVE<-DRIVE1)" + progress + "%";
 						}
 						else {
@@ -519,7 +518,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_ERR_RECON_5:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "ExtDRIVE failure,Currently copying(DRIVE1<-DRIVE2)" + progress + "%";
 						}
 						else {
@@ -531,7 +530,7 @@ namespace ElteLin
 						break;
 
 					case HDDSTS_ERR_RECON_6:
-						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == 0) {
+						if (fcsoftrasGetMirrorReconProgressP(HDDSTS_PRI_MAS, ref progress) == FCSRASAPI_SUCCESS) {
 							lblSmartState.Text = "ExtDRIVE failure,Currently copying(DRIVE1->DRIVE2)" + progress + "%";
 						}
 						else {
