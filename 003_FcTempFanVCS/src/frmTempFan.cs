@@ -307,11 +307,11 @@ namespace FcTempFanVCS
 		//================================
 		private void subSetFan()
 		{
-			byte[] midFf = new byte[1];
+			byte[] fanInfo = new byte[1];
 			byte[] RetData = new byte[11];
 			
             // 情報取得
-			int iTmp = fcsoftrasGetFanInfP( ref midFf);
+			int iTmp = fcsoftrasGetFanInfP( ref fanInfo);
 			// 成功?
 			if (iTmp == FCSRASAPI_SUCCESS)
 			{
@@ -325,7 +325,7 @@ namespace FcTempFanVCS
 					{
 						// Bit i of the info byte marks fan i as present. For example, 0x05 shows
 						// speeds for FAN1 and FAN3 and "None" for the rest.
-						if ((midFf[0] & (1 << i)) != 0)
+						if ((fanInfo[0] & (1 << i)) != 0)
 						{
 							// Each fan speed is a 16-bit little-endian value at bytes 2i+1 (low)
 							// and 2i+2 (high). Byte 0 is not read, and index 10 is the highest
