@@ -255,11 +255,11 @@ namespace ElteLin
 			// Both status and progress are queried with HDDSTS_PRI_MAS as the drive number, and
 			// only buff[1] is read. That byte is the array state code; buff[0] holds the HDDCONN_
 			// bits and the last two bytes are never examined.
-			int iState = fcsoftrasGetMirrorStatusP(HDDSTS_PRI_MAS, ref buff);
+			int iRet = fcsoftrasGetMirrorStatusP(HDDSTS_PRI_MAS, ref buff);
 
 			// Any non-zero result, not only FCSRASAPI_DRVERR, falls to the "None mirror board"
 			// branch with all lamps white.
-			if (iState == FCSRASAPI_SUCCESS) {
+			if (iRet == FCSRASAPI_SUCCESS) {
 				//ミラードライブ状態判定
 
 				switch (buff[1]) {
