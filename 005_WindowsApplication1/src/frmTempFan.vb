@@ -73,7 +73,7 @@ Partial Friend Class frmTempFan
 		Dim iRtn As Short
 		Dim buff(3) As Byte
 		iRtn = fcsoftrasGetTemp(buff)
-		If iRtn = 0 Then
+		If iRtn = FCSRASAPI_SUCCESS Then
 			lblTemp1.Text = "CPU   :" & buff(2)
 			lblTemp2.Text = "SYSTEM:" & buff(3)
 		Else
@@ -95,9 +95,9 @@ Partial Friend Class frmTempFan
 		Dim i As Short
 		
 		iRtn = fcsoftrasGetFanInf(buff1) 'Fan数の取得
-		If iRtn = 0 Then
+		If iRtn = FCSRASAPI_SUCCESS Then
 			iRtn = fcsoftrasGetFan(buff)
-			If iRtn = 0 Then
+			If iRtn = FCSRASAPI_SUCCESS Then
 				For i = 0 To 4
 					' Bit i of the fan-info byte marks fan i as present. Each speed is two bytes,
 					' low byte first, at indexes 2i+1 and 2i+2. For example, a mask of 5 shows
